@@ -328,6 +328,7 @@ Partial Public Class InteropToolStripControl
             End If
             FileImport.Image = My.Resources.Import
             FileExport.Image = My.Resources.export
+            Find.Image = My.Resources.find
             GoToSubtitle.Image = My.Resources._goto
             QuickView.Image = My.Resources.quickview
             Report.Image = My.Resources.reportview
