@@ -348,19 +348,19 @@ Partial Public Class InteropToolStripControl
     ''' Each scaling handler raises VideoScalingChanged with the value from its name: 100, 125, 150
     ''' or 200.
     ''' </summary>
-    Private Sub VideoScaling100_Click(sender As Object, e As EventArgs)
+    Private Sub VideoScaling100_Click(sender As Object, e As EventArgs) Handles VideoScaling100.Click
         RaiseEvent VideoScalingChanged(100)
     End Sub
 
-    Private Sub VideoScaling125_Click(sender As Object, e As EventArgs)
+    Private Sub VideoScaling125_Click(sender As Object, e As EventArgs) Handles VideoScaling125.Click
         RaiseEvent VideoScalingChanged(125)
     End Sub
 
-    Private Sub VideoScaling150_Click(sender As Object, e As EventArgs)
+    Private Sub VideoScaling150_Click(sender As Object, e As EventArgs) Handles VideoScaling150.Click
         RaiseEvent VideoScalingChanged(150)
     End Sub
 
-    Private Sub VideoScaling200_Click(sender As Object, e As EventArgs)
+    Private Sub VideoScaling200_Click(sender As Object, e As EventArgs) Handles VideoScaling200.Click
         RaiseEvent VideoScalingChanged(200)
     End Sub
 End Class

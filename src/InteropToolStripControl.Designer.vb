@@ -75,6 +75,11 @@ Partial Class InteropToolStripControl
         Me.ToolStripMenuItem6 = New System.Windows.Forms.ToolStripSeparator()
         Me.KFlat3996X2160ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.KScope1714X4096ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.VideoScaling = New System.Windows.Forms.ToolStripMenuItem()
+        Me.VideoScaling100 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.VideoScaling125 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.VideoScaling150 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.VideoScaling200 = New System.Windows.Forms.ToolStripMenuItem()
         Me.DisplayFont = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripSeparator()
         Me.LoadPresets = New System.Windows.Forms.ToolStripMenuItem()
@@ -404,7 +409,7 @@ Partial Class InteropToolStripControl
         '
         'cmDisplay
         '
-        Me.cmDisplay.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.VideoAspectRatio, Me.VideoFormat, Me.DisplayFont, Me.ToolStripMenuItem3, Me.LoadPresets})
+        Me.cmDisplay.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.VideoAspectRatio, Me.VideoFormat, Me.VideoScaling, Me.DisplayFont, Me.ToolStripMenuItem3, Me.LoadPresets})
         Me.cmDisplay.Name = "cmDisplay"
         Me.cmDisplay.ShowItemToolTips = False
         Me.cmDisplay.Size = New System.Drawing.Size(231, 98)
@@ -550,6 +555,37 @@ Partial Class InteropToolStripControl
         Me.KScope1714X4096ToolStripMenuItem.Name = "KScope1714X4096ToolStripMenuItem"
         Me.KScope1714X4096ToolStripMenuItem.Size = New System.Drawing.Size(192, 22)
         Me.KScope1714X4096ToolStripMenuItem.Text = "4K Scope (4096 x 1714)"
+        '
+        'VideoScaling
+        '
+        Me.VideoScaling.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.VideoScaling100, Me.VideoScaling125, Me.VideoScaling150, Me.VideoScaling200})
+        Me.VideoScaling.Name = "VideoScaling"
+        Me.VideoScaling.Size = New System.Drawing.Size(230, 22)
+        Me.VideoScaling.Text = "Video Scaling"
+        '
+        'VideoScaling100
+        '
+        Me.VideoScaling100.Name = "VideoScaling100"
+        Me.VideoScaling100.Size = New System.Drawing.Size(102, 22)
+        Me.VideoScaling100.Text = "100%"
+        '
+        'VideoScaling125
+        '
+        Me.VideoScaling125.Name = "VideoScaling125"
+        Me.VideoScaling125.Size = New System.Drawing.Size(102, 22)
+        Me.VideoScaling125.Text = "125%"
+        '
+        'VideoScaling150
+        '
+        Me.VideoScaling150.Name = "VideoScaling150"
+        Me.VideoScaling150.Size = New System.Drawing.Size(102, 22)
+        Me.VideoScaling150.Text = "150%"
+        '
+        'VideoScaling200
+        '
+        Me.VideoScaling200.Name = "VideoScaling200"
+        Me.VideoScaling200.Size = New System.Drawing.Size(102, 22)
+        Me.VideoScaling200.Text = "200%"
         '
         'DisplayFont
         '

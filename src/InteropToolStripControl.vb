@@ -56,6 +56,11 @@ Partial Public Class InteropToolStripControl
     Friend WithEvents KScope1714X4096ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents NetflixToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SCCToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VideoScaling As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VideoScaling100 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VideoScaling125 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VideoScaling150 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VideoScaling200 As System.Windows.Forms.ToolStripMenuItem
     ''' <summary>
     ''' Inside this class the name Update hides the inherited Control.Update method, so a bare
     ''' Update here means this button. MyBase.Update is needed to force a repaint of the control.
