@@ -19,8 +19,7 @@ Friend Module ComRegistration
         Using classKey As RegistryKey = Registry.ClassesRoot.CreateSubKey(ClassKeyName(t))
             classKey.CreateSubKey("Control").Close()
             Using miscStatus As RegistryKey = classKey.CreateSubKey("MiscStatus")
-                ' OLEMISC_RECOMPOSEONRESIZE, CANTLINKINSIDE, INSIDEOUT, ACTIVATEWHENVISIBLE and
-                ' SETCLIENTSITEFIRST.
+                ' OLEMISC_RECOMPOSEONRESIZE, INSIDEOUT, ACTIVATEWHENVISIBLE and SETCLIENTSITEFIRST.
                 miscStatus.SetValue("", "131457")
             End Using
             Using typeLib As RegistryKey = classKey.CreateSubKey("TypeLib")

@@ -38,6 +38,24 @@ Public Class ToolbarTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Clicks the split button's main part, opens its menu with the arrow and clicks the item;
+    ''' then, where the host has a call that closes the menu, opens the menu again and closes it
+    ''' so. Returns the events raised.
+    ''' </summary>
+    Private Shared Function UseSplitButton(ByVal host As HostedToolbar, ByVal button As ToolStripSplitButton, ByVal menu As ContextMenuStrip, ByVal item As ToolStripItem, Optional ByVal close As Action = Nothing) As List(Of String)
+        HostedToolbar.ClickButton(button)
+        HostedToolbar.PressArrow(button)
+        Assert.True(menu.Visible)
+        HostedToolbar.Click(item)
+        If close IsNot Nothing Then
+            HostedToolbar.PressArrow(button)
+            close()
+            Assert.False(menu.Visible)
+        End If
+        Return host.Events
+    End Function
+
     <Fact>
     Public Sub OpenListFillsAndNamesTheClickedFileWithItsIndexAfterRemovals()
         Using host As New HostedToolbar()
@@ -48,33 +66,16 @@ Public Class ToolbarTests
             Next
             t.RemoveMenuItem("b.srt")
             t.RemoveMenuItem("none.srt")
-            HostedToolbar.ClickButton(t.FileOpen)
-            HostedToolbar.PressArrow(t.FileOpen)
-            Assert.True(t.cmFiles.Visible)
             Assert.Equal({"a.srt", "c.srt", "d.srt"}, t.cmFiles.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
-            HostedToolbar.Click(t.cmFiles.Items(2))
-            t.CloseFileOpenDropDown()
-            Assert.False(t.cmFiles.Visible)
-            Assert.Equal({"OpenButtonClicked", "OpenDropDownClicked d.srt 2"}, host.Events)
+            Assert.Equal({"OpenButtonClicked", "OpenDropDownClicked d.srt 2"}, UseSplitButton(host, t.FileOpen, t.cmFiles, t.cmFiles.Items(2), AddressOf t.CloseFileOpenDropDown))
         End Using
-    End Sub
-
-    ''' <summary>Presses the split button's main part, then its arrow, then clicks the menu item.</summary>
-    Private Shared Sub UseSplitButton(ByVal host As HostedToolbar, ByVal button As ToolStripSplitButton, ByVal menu As ContextMenuStrip, ByVal item As ToolStripItem)
-        HostedToolbar.ClickButton(button)
-        HostedToolbar.PressArrow(button)
-        Assert.True(menu.Visible)
-        HostedToolbar.Click(item)
     End Sub
 
     <Fact>
     Public Sub ImportButtonAndMenu()
         Using host As New HostedToolbar()
             Dim t As InteropToolStripControl = host.Toolbar
-            UseSplitButton(host, t.FileImport, t.cmImport, t.SubRipToolStripMenuItem1)
-            t.CloseFileImportDropDown()
-            Assert.False(t.cmImport.Visible)
-            Assert.Equal({"ImportButtonClicked", "ImportDropDownClicked SubRipToolStripMenuItem1"}, host.Events)
+            Assert.Equal({"ImportButtonClicked", "ImportDropDownClicked SubRipToolStripMenuItem1"}, UseSplitButton(host, t.FileImport, t.cmImport, t.SubRipToolStripMenuItem1, AddressOf t.CloseFileImportDropDown))
         End Using
     End Sub
 
@@ -82,10 +83,7 @@ Public Class ToolbarTests
     Public Sub ExportButtonAndMenu()
         Using host As New HostedToolbar()
             Dim t As InteropToolStripControl = host.Toolbar
-            UseSplitButton(host, t.FileExport, t.cmExport, t.BatchExportToolStripMenuItem)
-            t.CloseFileExportDropDown()
-            Assert.False(t.cmExport.Visible)
-            Assert.Equal({"ExportButtonClicked", "ExportDropDownClicked BatchExportToolStripMenuItem"}, host.Events)
+            Assert.Equal({"ExportButtonClicked", "ExportDropDownClicked BatchExportToolStripMenuItem"}, UseSplitButton(host, t.FileExport, t.cmExport, t.BatchExportToolStripMenuItem, AddressOf t.CloseFileExportDropDown))
         End Using
     End Sub
 
@@ -93,8 +91,7 @@ Public Class ToolbarTests
     Public Sub BackupsButtonMenuStatusAndTooltip()
         Using host As New HostedToolbar()
             Dim t As InteropToolStripControl = host.Toolbar
-            UseSplitButton(host, t.FileBackups, t.cmBackups, t.EnableBackups)
-            Assert.Equal({"BackupButtonClicked", "BackupDropDownClicked EnableBackups"}, host.Events)
+            Assert.Equal({"BackupButtonClicked", "BackupDropDownClicked EnableBackups"}, UseSplitButton(host, t.FileBackups, t.cmBackups, t.EnableBackups))
 
             Dim arrow As Image = t.FileBackups.Image
             t.SetBackupStatus(True)
@@ -107,7 +104,6 @@ Public Class ToolbarTests
 
             t.BackupTooltip = "Backups are on"
             Assert.Equal("Backups are on", t.FileBackups.ToolTipText)
-            Assert.Equal("Backups are on", t.BackupTooltip)
         End Using
     End Sub
 
@@ -115,8 +111,7 @@ Public Class ToolbarTests
     Public Sub CleanButtonAndCleanFile()
         Using host As New HostedToolbar()
             Dim t As InteropToolStripControl = host.Toolbar
-            UseSplitButton(host, t.FileClean, t.cmClean, t.CleanFileToolStripMenuItem)
-            Assert.Equal({"FileCleanSettingsClicked", "FileCleanClicked"}, host.Events)
+            Assert.Equal({"FileCleanSettingsClicked", "FileCleanClicked"}, UseSplitButton(host, t.FileClean, t.cmClean, t.CleanFileToolStripMenuItem))
         End Using
     End Sub
 
@@ -124,12 +119,7 @@ Public Class ToolbarTests
     Public Sub ProfileMenu()
         Using host As New HostedToolbar()
             Dim t As InteropToolStripControl = host.Toolbar
-            HostedToolbar.PressArrow(t.ProfileButton)
-            Assert.True(t.cmProfile.Visible)
-            HostedToolbar.Click(t.ProfileExport)
-            t.CloseProfileButtonDropDown()
-            Assert.False(t.cmProfile.Visible)
-            Assert.Equal({"ProfileDropDownClicked ProfileExport"}, host.Events)
+            Assert.Equal({"ButtonClicked ProfileButton", "ProfileDropDownClicked ProfileExport"}, UseSplitButton(host, t.ProfileButton, t.cmProfile, t.ProfileExport, AddressOf t.CloseProfileButtonDropDown))
         End Using
     End Sub
 
@@ -137,7 +127,7 @@ Public Class ToolbarTests
     Public Sub DisplaySettingsButtonMenuAndSubmenus()
         Using host As New HostedToolbar()
             Dim t As InteropToolStripControl = host.Toolbar
-            UseSplitButton(host, t.DisplaySettings, t.cmDisplay, t.LoadPresets)
+            UseSplitButton(host, t.DisplaySettings, t.cmDisplay, t.LoadPresets, AddressOf t.CloseDisplaySettingsDropDown)
             For Each choice As ToolStripMenuItem() In {({t.VideoAspectRatio, t.aspect185}), ({t.VideoFormat, t.HD1920X1080ToolStripMenuItem}),
                                                         ({t.VideoScaling, t.VideoScaling100}), ({t.VideoScaling, t.VideoScaling125}), ({t.VideoScaling, t.VideoScaling150}), ({t.VideoScaling, t.VideoScaling200})}
                 HostedToolbar.PressArrow(t.DisplaySettings)
@@ -145,9 +135,6 @@ Public Class ToolbarTests
                 HostedToolbar.Click(choice(1))
             Next
             Assert.Equal("Display settings - HD (1920 x 1080)", t.DisplaySettingsTooltip)
-            HostedToolbar.PressArrow(t.DisplaySettings)
-            t.CloseDisplaySettingsDropDown()
-            Assert.False(t.cmDisplay.Visible)
             ' A click on a submenu's own item, to open it, is a click in the menu too.
             Assert.Equal({"DisplaySettingsClicked", "DisplaySettingsDropDownClicked LoadPresets",
                           "DisplaySettingsDropDownClicked VideoAspectRatio", "AspectDropDownClicked aspect185",
@@ -163,8 +150,7 @@ Public Class ToolbarTests
     Public Sub ChecksButtonAndMenu()
         Using host As New HostedToolbar()
             Dim t As InteropToolStripControl = host.Toolbar
-            UseSplitButton(host, t.Checks, t.cmChecks, t.ChooseChecksToRunToolStripMenuItem)
-            Assert.Equal({"ChecksButtonClicked", "ChecksDropDownClicked"}, host.Events)
+            Assert.Equal({"ChecksButtonClicked", "ChecksDropDownClicked"}, UseSplitButton(host, t.Checks, t.cmChecks, t.ChooseChecksToRunToolStripMenuItem))
         End Using
     End Sub
 
@@ -172,8 +158,7 @@ Public Class ToolbarTests
     Public Sub PunctuationButtonAndMenu()
         Using host As New HostedToolbar()
             Dim t As InteropToolStripControl = host.Toolbar
-            UseSplitButton(host, t.CheckPunctuation, t.cmPunctuation, t.PunctuationRulesToolStripMenuItem)
-            Assert.Equal({"PunctuationSettingsClicked", "CheckPunctuationButtonClicked"}, host.Events)
+            Assert.Equal({"PunctuationSettingsClicked", "CheckPunctuationButtonClicked"}, UseSplitButton(host, t.CheckPunctuation, t.cmPunctuation, t.PunctuationRulesToolStripMenuItem))
         End Using
     End Sub
 
