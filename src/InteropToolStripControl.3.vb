@@ -317,7 +317,8 @@ Partial Public Class InteropToolStripControl
        Public Sub RemoveMenuItem(ByVal menuItemName As String) Implements _InteropToolStripControl.RemoveMenuItem
 
            Try
-               For Each mi As ToolStripItem In cmFiles.Items
+               ' A copy is walked, so removing an item does not end the loop before later duplicates.
+               For Each mi As ToolStripItem In cmFiles.Items.Cast(Of ToolStripItem)().ToArray()
 
                    If mi.Name = menuItemName Then
 
@@ -557,23 +558,23 @@ Partial Public Class InteropToolStripControl
        Public Function GetDisplayFont(ByRef fName As String, ByRef fSize As Single, ByRef fBold As Boolean) As Boolean _
            Implements _InteropToolStripControl.GetDisplayFont
 
-           Dim locFD As New FontDialog
            ' The starting font is always Regular, so an incoming bold setting is not shown in the
            ' dialog.
-           Dim locFont As New Font(fName, fSize, FontStyle.Regular)
+           Using locFD As New FontDialog, locFont As New Font(fName, fSize, FontStyle.Regular)
 
-           locFD.AllowScriptChange = True
-           locFD.ShowEffects = False
-           locFD.Font = locFont
+               locFD.AllowScriptChange = True
+               locFD.ShowEffects = False
+               locFD.Font = locFont
 
-           ' The ByRef arguments are written only on OK. On cancel they keep their input values
-           ' and the function returns False.
-           If locFD.ShowDialog = DialogResult.OK Then
-               fName = locFD.Font.Name
-               fSize = locFD.Font.Size
-               fBold = locFD.Font.Bold
-               Return True
-           End If
+               ' The ByRef arguments are written only on OK. On cancel they keep their input values
+               ' and the function returns False.
+               If locFD.ShowDialog = DialogResult.OK Then
+                   fName = locFD.Font.Name
+                   fSize = locFD.Font.Size
+                   fBold = locFD.Font.Bold
+                   Return True
+               End If
+           End Using
 
            Return False
 

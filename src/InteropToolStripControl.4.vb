@@ -161,20 +161,20 @@ Partial Public Class InteropToolStripControl
         Catch exc As Exception
             MsgBox("Cannot read from server: " & exc.Message, MsgBoxStyle.Critical)
             Return False
+        Finally
+            ' Closing the response stream also closes the response and frees its connection.
+            s.Close()
         End Try
 
         'Write the file to a temp directory
         Try
             tempVersionFile = System.IO.Path.GetTempPath & "\version.txt"
             ' FileMode.Create overwrites any version.txt left by an earlier check.
-            Dim writeStream As New FileStream(tempVersionFile, FileMode.Create, FileAccess.Write)
-
-            ' readbytes is the sum of every chunk written to the memory stream, so it always
-            ' equals the length of versiondata and the whole download is written.
-            Call writeStream.Write(versiondata, 0, readbytes)
-
-            s.Close()
-            writeStream.Close()
+            Using writeStream As New FileStream(tempVersionFile, FileMode.Create, FileAccess.Write)
+                ' readbytes is the sum of every chunk written to the memory stream, so it always
+                ' equals the length of versiondata and the whole download is written.
+                Call writeStream.Write(versiondata, 0, readbytes)
+            End Using
 
         Catch exc As Exception
             MsgBox("Cannot save temporary version file to disk: " & exc.Message, MsgBoxStyle.Critical)
@@ -203,7 +203,8 @@ Partial Public Class InteropToolStripControl
     End Function
 
     ''' <summary>
-    ''' Downloads the change notes in the same way as the version file and returns their full text.
+    ''' Downloads the change notes in the same way as the version file and returns their full text,
+    ''' or Nothing when they cannot be downloaded or saved.
     ''' </summary>
     Public Function GetWebChangesFile() As String
         'Get the URL to the webpage that contains the changes file
@@ -221,7 +222,7 @@ Partial Public Class InteropToolStripControl
             contentLength = mywebresponse.ContentLength
         Catch exc As Exception
             MsgBox("Cannot connect to server", MsgBoxStyle.Critical, exc.Message)
-            Return False
+            Return Nothing
         End Try
 
         Dim changesdata As Byte() = New Byte() {}
@@ -248,23 +249,23 @@ Partial Public Class InteropToolStripControl
             End Using
         Catch exc As Exception
             MsgBox("Cannot read from server: " & exc.Message, MsgBoxStyle.Critical)
-            Return False
+            Return Nothing
+        Finally
+            ' Closing the response stream also closes the response and frees its connection.
+            s.Close()
         End Try
 
         'Write the file to a temp directory
         Try
             tempChangesFile = System.IO.Path.GetTempPath & "\changes.txt"
-            Dim writeStream As New FileStream(tempChangesFile, FileMode.Create, FileAccess.Write)
-
-            ' As with the version file, readbytes always equals the length of changesdata.
-            Call writeStream.Write(changesdata, 0, readbytes)
-
-            s.Close()
-            writeStream.Close()
+            Using writeStream As New FileStream(tempChangesFile, FileMode.Create, FileAccess.Write)
+                ' As with the version file, readbytes always equals the length of changesdata.
+                Call writeStream.Write(changesdata, 0, readbytes)
+            End Using
 
         Catch exc As Exception
             MsgBox("Cannot save temporary version file to disk: " & exc.Message, MsgBoxStyle.Critical)
-            Return False
+            Return Nothing
         End Try
         'Read the file from disk
         changes = ""

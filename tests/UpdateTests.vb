@@ -97,6 +97,18 @@ Public Class UpdateTests
             HostedToolbar.Click(host.Toolbar.Update)
             Assert.NotNull(answer.Shown)
             Assert.DoesNotContain("UpdateButtonClicked", host.Events)
+            ' Changes that cannot be had are no text of their own in the question.
+            Dim proxy As IWebProxy = WebRequest.DefaultWebProxy
+            WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & UpdateServerFixture.FreePort())
+            Try
+                Dim question As DialogAnswer = Nothing
+                answer = New DialogAnswer("OK", Sub(dialog) question = New DialogAnswer("Cancel"))
+                HostedToolbar.Click(host.Toolbar.Update)
+                Assert.Equal("Cannot connect to server", answer.Shown)
+                Assert.Equal(vbCrLf & vbCrLf & "Do you want to update now?", question.Shown)
+            Finally
+                WebRequest.DefaultWebProxy = proxy
+            End Try
         End Using
     End Sub
 
