@@ -494,7 +494,7 @@ Partial Public Class InteropToolStripControl
            RaiseEvent FileCleanClicked()
        End Sub
 
-       Private Sub VideoAspectRatio__DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles VideoAspectRatio.DropDownItemClicked
+       Private Sub VideoAspectRatio_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles VideoAspectRatio.DropDownItemClicked
            RaiseEvent AspectDropDownClicked(e.ClickedItem.Name)
        End Sub
        Private Sub VideoFormat_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles VideoFormat.DropDownItemClicked
@@ -506,7 +506,7 @@ Partial Public Class InteropToolStripControl
 
        End Sub
 
-       Private Sub Update_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Update.Click
+       Private Sub Update_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Update.Click
 
            ToolStripMain.Capture = False
            ' UpdateButtonClicked is raised only when the user confirms with OK; Cancel raises
@@ -517,7 +517,7 @@ Partial Public Class InteropToolStripControl
 
        End Sub
 
-       Private Sub DisplaySettings_ButtonClick_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles DisplaySettings.ButtonClick
+       Private Sub DisplaySettings_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DisplaySettings.ButtonClick
 
            RaiseEvent DisplaySettingsClicked()
 
