@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports System.ComponentModel
 
 Partial Public Class InteropToolStripControl
        Inherits System.Windows.Forms.UserControl
@@ -402,8 +401,7 @@ Partial Public Class InteropToolStripControl
        End Sub
        Private Sub FileOpen_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmFiles.ItemClicked
 
-           Dim clickedItem As Integer
-           clickedItem = cmFiles.Items.IndexOf(e.ClickedItem)
+           Dim clickedItem As Integer = cmFiles.Items.IndexOf(e.ClickedItem)
            ToolStripMain.Capture = False
            ' The index is the item's position in cmFiles. After ClearOpenDropDownItems and then
            ' AddMenuItem("a") and AddMenuItem("b"), clicking "b" gives index 1.

@@ -1,7 +1,4 @@
-Imports System.Windows.Forms
-Imports System.Drawing
 Imports System.Net
-Imports System.Runtime.InteropServices
 Imports System.IO
 Partial Public Class InteropToolStripControl
     Inherits System.Windows.Forms.UserControl
@@ -115,14 +112,12 @@ Partial Public Class InteropToolStripControl
         Dim sURL As String = "http://www.vendor.example/downloads/app6/version.txt"
 
         Dim s As Stream
-        Dim contentLength As Long
         Dim tempVersionFile As String
 
         Try
             Dim mywebrequest As HttpWebRequest = DirectCast(WebRequest.Create(sURL), HttpWebRequest)
             Dim mywebresponse As HttpWebResponse = DirectCast(mywebrequest.GetResponse(), HttpWebResponse)
             s = mywebresponse.GetResponseStream()
-            contentLength = mywebresponse.ContentLength
         Catch exc As Exception
             ' Every failure path shows a message box and returns False, so the caller never sees
             ' the exception.
@@ -132,12 +127,10 @@ Partial Public Class InteropToolStripControl
 
         Dim versiondata As Byte() = New Byte() {}
 
-        ' Used to determine when to stop reading from the network stream.
-        Dim readbytes As Integer
-        ' Reads the response in 4096-byte blocks until Read returns 0. The content length from the
-        ' response is not used to decide when to stop.
+        ' Counts the bytes read from the network stream.
+        Dim readbytes As Integer = 0
+        ' Reads the response in 4096-byte blocks until Read returns 0.
         Dim chunk(4095) As Byte
-        readbytes = 0
 
         Try
             ' The download is kept in memory first and written to disk only after the stream has
@@ -211,7 +204,6 @@ Partial Public Class InteropToolStripControl
         Dim sURL As String = "http://www.vendor.example/downloads/app6/changes.txt"
 
         Dim s As Stream
-        Dim contentLength As Long
         Dim tempChangesFile As String
         Dim changes As String
 
@@ -219,7 +211,6 @@ Partial Public Class InteropToolStripControl
             Dim mywebrequest As HttpWebRequest = DirectCast(WebRequest.Create(sURL), HttpWebRequest)
             Dim mywebresponse As HttpWebResponse = DirectCast(mywebrequest.GetResponse(), HttpWebResponse)
             s = mywebresponse.GetResponseStream()
-            contentLength = mywebresponse.ContentLength
         Catch exc As Exception
             MsgBox("Cannot connect to server", MsgBoxStyle.Critical, exc.Message)
             Return Nothing
@@ -227,10 +218,9 @@ Partial Public Class InteropToolStripControl
 
         Dim changesdata As Byte() = New Byte() {}
 
-        ' Used to determine when to stop reading from the network stream.
-        Dim readbytes As Integer
+        ' Counts the bytes read from the network stream.
+        Dim readbytes As Integer = 0
         Dim chunk(4095) As Byte
-        readbytes = 0
 
         Try
             Using received As New MemoryStream()
@@ -268,7 +258,6 @@ Partial Public Class InteropToolStripControl
             Return Nothing
         End Try
         'Read the file from disk
-        changes = ""
         Using sReader As StreamReader = New StreamReader(tempChangesFile)
             ' The whole file is returned without parsing, so an empty download returns an empty
             ' string.
