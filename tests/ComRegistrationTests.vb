@@ -3,8 +3,8 @@ Imports System.Runtime.InteropServices
 Imports Microsoft.Win32
 
 ''' <summary>
-''' Job 20: the control's registration functions, called as regasm calls them. Under Mono the
-''' registry keeps its keys in files.
+''' The control's registration functions, called as regasm calls them. Under Mono the registry
+''' keeps its keys in files.
 ''' </summary>
 Public Class ComRegistrationTests
 

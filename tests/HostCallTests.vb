@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>Jobs 15 to 19 and 21: what the host calls on the control, and the control's own events.</summary>
+''' <summary>What the host calls on the control, and the control's own events.</summary>
 Public Class HostCallTests
 
     Private Shared Sub Raise(ByVal target As Control, ByVal onEvent As String)

@@ -2,7 +2,7 @@ Imports System.Collections.Generic
 Imports System.Collections.Specialized
 Imports UserSettings = InteropToolStripControl.My.MySettings
 
-''' <summary>Job 14: the strip's layout in the user settings.</summary>
+''' <summary>The strip's layout in the user settings.</summary>
 Public Class LayoutTests
 
     Private Shared Function Saved(ByVal ParamArray names As String()) As StringCollection

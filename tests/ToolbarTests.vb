@@ -1,6 +1,6 @@
 ''' <summary>
-''' Jobs 1 to 11: the strip, its buttons and the menus of its split buttons, clicked on a shown
-''' toolbar as a user clicks them.
+''' The strip, its buttons and the menus of its split buttons, clicked on a shown toolbar as a
+''' user clicks them.
 ''' </summary>
 Public Class ToolbarTests
 

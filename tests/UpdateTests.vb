@@ -40,7 +40,7 @@ Public NotInheritable Class UpdateServerFixture
 
 End Class
 
-''' <summary>Jobs 12 and 13: the update check and the Update button.</summary>
+''' <summary>The update check and the Update button.</summary>
 Public Class UpdateTests
     Implements IClassFixture(Of UpdateServerFixture)
 
