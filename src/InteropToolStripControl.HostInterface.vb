@@ -141,7 +141,7 @@ Partial Public Class InteropToolStripControl
            End Set
        End Property
 
-       ' Properties to check visiblian and handle early binding clients like vb.net
+       ' Properties to check visibility and handle early binding clients like vb.net
 
        Property ButtonVisible(ByVal buttonName As String) As Boolean Implements _InteropToolStripControl.ButtonVisible
            Get

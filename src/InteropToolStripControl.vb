@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-<Global.Microsoft.VisualBasic.ComClass("7ffba7d5-bb44-4f23-92df-0de53657ba75", "b36e37d9-e9b1-4cb7-9555-389fa1b30d30", "6077914f-5d34-4f50-9b68-2f5e7afc96b2")> _
+<Global.Microsoft.VisualBasic.ComClass(InteropToolStripControl.ClassId, InteropToolStripControl.InterfaceId, InteropToolStripControl.EventsId)> _
 Partial Public Class InteropToolStripControl
     Inherits System.Windows.Forms.UserControl
 
